@@ -42,6 +42,7 @@ Public Class SqlServerFixture
 
     ''' <summary>Creates EACS_63 from the schema, as the README's step does, after dropping it.</summary>
     Shared Sub CreateDatabase(data As String)
+        SqlConnection.ClearAllPools()
         IO.File.Delete(IO.Path.Combine(data, "EACS_63.sqlite"))
         Using create = StandIn(data, "create EACS_63 """ & IO.Path.Combine(Folder, "EACS_63.sql") & """")
             create.WaitForExit()

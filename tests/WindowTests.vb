@@ -1,4 +1,4 @@
-''' <summary>Jobs 1 to 4: the window, its languages, Gözat and Çıkış.</summary>
+''' <summary>Jobs 1 to 5: the window, its languages, Gözat, Çıkış and Aktar with no path.</summary>
 Public Class WindowTests
     <Fact>
     Public Sub StartShowsTurkish()
@@ -55,5 +55,18 @@ Public Class WindowTests
         Dim output = RunChild(Nothing, "exit")
         Assert.Contains("Form1 shown", output)
         Assert.EndsWith("EXIT 0", output)
+    End Sub
+
+    <Fact>
+    Public Sub TransferWithoutAPathWarnsInTheChosenLanguage()
+        RunUi(Sub()
+                  Using f = ShowForm()
+                      Dim seen = Answering(Sub() f.Button3.PerformClick())
+                      f.ComboBox1.SelectedIndex = 0
+                      seen.AddRange(Answering(Sub() f.Button3.PerformClick()))
+                      Assert.Equal({"UYARI|Aktarılacak Dosyayı Seçiniz !", "UYARI|please Select Transfer File !"}, seen)
+                      Assert.True(f.Button3.Enabled AndAlso f.Button1.Enabled)
+                  End Using
+              End Sub)
     End Sub
 End Class

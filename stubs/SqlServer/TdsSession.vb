@@ -255,7 +255,8 @@ Class TdsSession
         w.Write(CByte(&H81))
         w.Write(CUShort(reader.FieldCount))
         For i = 0 To reader.FieldCount - 1
-            types(i) = reader.GetFieldType(i)
+            ' SQLite's driver reads smalldatetime columns as text; they go out as datetime.
+            types(i) = If(reader.GetDataTypeName(i).Equals("smalldatetime", StringComparison.OrdinalIgnoreCase), GetType(DateTime), reader.GetFieldType(i))
             w.Write(0)
             w.Write(CUShort(1))
             Select Case Type.GetTypeCode(types(i))
