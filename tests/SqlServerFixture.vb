@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports System.Net.Sockets
 
 ''' <summary>
 ''' Starts the SQL Server stand-in (the default instance, on port 1433) for the tests that need it,
@@ -18,24 +17,17 @@ Public Class SqlServerFixture
         Return folderPath
     End Function
 
-    ''' <summary>Starts a stand-in with these arguments and waits until its port answers.</summary>
+    ''' <summary>Starts a stand-in and waits for the line it prints once it listens.</summary>
     Shared Function Start(data As String, Optional instance As String = "MSSQLSERVER", Optional port As Integer = 1433) As Process
         Dim server = StandIn(data, instance & " " & port)
-        For attempt = 1 To 100
-            Try
-                Using probe As New TcpClient("127.0.0.1", port)
-                    Return server
-                End Using
-            Catch ex As SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
-        Throw New Exception("the stand-in did not start")
+        If server.StandardOutput.ReadLine() Is Nothing Then Throw New Exception("the stand-in did not start")
+        Return server
     End Function
 
     Shared Function StandIn(data As String, args As String) As Process
         Dim info As New ProcessStartInfo("mono", """" & IO.Path.Combine(Folder, "SqlServerStandIn.exe") & """ " & args)
         info.UseShellExecute = False
+        info.RedirectStandardOutput = True
         info.EnvironmentVariables("SQLSERVER_DATA") = data
         Return Process.Start(info)
     End Function

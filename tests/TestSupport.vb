@@ -8,8 +8,24 @@ Imports System.Threading
 Module TestSupport
     Const Hidden As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
 
-    ''' <summary>Runs a test body on a thread of its own that can own windows.</summary>
+    Private Running As Boolean
+
+    ''' <summary>
+    ''' Runs a test body on a thread of its own that can own windows. Should Form1 reach End inside
+    ''' it, the test runner is killed, so that the run fails instead of ending as if it passed.
+    ''' </summary>
     Sub RunUi(body As Action)
+        Static watching As Boolean
+        If Not watching Then
+            watching = True
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub()
+                                                                If Running Then
+                                                                    Console.WriteLine("End was reached inside a test")
+                                                                    Process.GetCurrentProcess().Kill()
+                                                                End If
+                                                            End Sub
+        End If
+        Running = True
         Dim failure As Exception = Nothing
         Dim t As New Thread(Sub()
                                 Try
@@ -21,6 +37,7 @@ Module TestSupport
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
         t.Join()
+        Running = False
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 

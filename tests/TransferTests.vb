@@ -69,6 +69,17 @@ Public Class TransferTests
     End Sub
 
     <Fact>
+    Public Sub WithSQLEXPRESSRegisteredButNotAnsweringTheDefaultInstanceIsUsed()
+        Registry.LocalMachine.CreateSubKey("Software\Microsoft\Microsoft SQL Server\SQLEXPRESS")
+        Try
+            Transfer()
+        Finally
+            Registry.LocalMachine.DeleteSubKey("Software\Microsoft\Microsoft SQL Server\SQLEXPRESS")
+        End Try
+        Assert.Equal(2, SqlServerFixture.Query("select * from Gates").Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub ActiveGatesNotYetThereAreInserted()
         RunStep("KapiAktar")
         RunStep("KapiAktar")
