@@ -60,6 +60,11 @@ Module TestSupport
         Return GetType(Form1).GetField(name, Hidden).GetValue(f)
     End Function
 
+    ''' <summary>Sets the server name as Button3_Click does when no SQLEXPRESS key is found.</summary>
+    Sub UseDefaultInstance(f As Form1)
+        GetType(Form1).GetField("AnaFormVeritabaniAdi", Hidden).SetValue(f, ".")
+    End Sub
+
     ''' <summary>
     ''' Runs action while every message box that opens is printed as "caption|text", recorded and
     ''' closed, and every file dialog is handed to answerDialog.

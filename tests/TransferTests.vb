@@ -30,7 +30,7 @@ Public Class TransferTests
         RunUi(Sub()
                   Using f = ShowForm()
                       f.TextBox1.Text = ReadingTests.Fixture
-                      GetType(Form1).GetField("AnaFormVeritabaniAdi", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, ".")
+                      UseDefaultInstance(f)
                       Assert.Empty(Answering(Sub() CallPrivate(f, name)))
                   End Using
               End Sub)

@@ -2,7 +2,6 @@
 ' program reads the AC-062 .mdb through these classes where that provider can't be had. The reading
 ' itself is done by Debian's mdbtools, through its ODBC driver and unixODBC.
 Imports System.Data.Odbc
-Imports System.Runtime.InteropServices
 
 Namespace Global.System.Data.OleDb
 
