@@ -1,5 +1,3 @@
-Imports System.Data.SqlClient
-
 ''' <summary>
 ''' Starts the SQL Server stand-in (the default instance, on port 1433) for the tests that need it,
 ''' with a data folder of its own, and ends it afterwards.

@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports System.Threading
-
 ''' <summary>
 ''' What the tests share: Form1 shown as the program shows it, its private members, and a timer
 ''' that answers the message boxes and file dialogs that Form1 opens.

@@ -1,5 +1,3 @@
-Imports Microsoft.Win32
-
 ''' <summary>Jobs 6 to 10: the transfer from the Aktar button, against the SQL Server stand-in.</summary>
 <Collection("SQL Server")>
 Public Class TransferTests

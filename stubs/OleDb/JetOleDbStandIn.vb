@@ -1,7 +1,6 @@
 ' Stand-in for the Jet OLE DB provider (Microsoft.Jet.OLEDB.4.0), which only Windows has: the
 ' program reads the AC-062 .mdb through these classes where that provider can't be had. The reading
 ' itself is done by Debian's mdbtools, through its ODBC driver and unixODBC.
-Imports System.Data.Odbc
 
 Namespace Global.System.Data.OleDb
 
@@ -34,7 +33,7 @@ Namespace Global.System.Data.OleDb
         Public Function Fill(ByVal dataSet As DataSet, ByVal srcTable As String) As Integer
             Dim odbcText = "Driver=libmdbodbc.so;DBQ=" & Connection.DataSource
             Dim names = ColumnNames(odbcText, SelectText)
-            Using odbc As New OdbcConnection(odbcText), command As New OdbcCommand(SelectText, odbc)
+            Using odbc As New Odbc.OdbcConnection(odbcText), command As New Odbc.OdbcCommand(SelectText, odbc)
                 odbc.Open()
                 Using reader = command.ExecuteReader()
                     Dim table = dataSet.Tables.Add(srcTable)

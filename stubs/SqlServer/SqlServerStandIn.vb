@@ -5,10 +5,6 @@
 '   SqlServerStandIn.exe [instance [port]]       serve (default: MSSQLSERVER on port 1433)
 '   SqlServerStandIn.exe create NAME schema.sql  create database NAME from a schema file
 ' It runs until its process is ended.
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Threading
-Imports Microsoft.Win32
 
 Module SqlServerStandIn
     Public ReadOnly DataFolder As String = If(Environment.GetEnvironmentVariable("SQLSERVER_DATA"), Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data"))

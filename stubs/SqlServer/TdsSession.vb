@@ -1,7 +1,6 @@
 ' Part of the SQL Server stand-in: one client connection, spoken in TDS 7.4. It answers PRELOGIN
 ' (no encryption) and LOGIN7 (the sign-in token is taken as it comes), then runs SQL batches and
 ' sp_executesql calls on the login's database and sends back result sets, row counts and errors.
-Imports System.Net.Sockets
 
 Class TdsSession
     Private Shared ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}
