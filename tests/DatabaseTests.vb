@@ -9,7 +9,7 @@ Public Class DatabaseTests
 
     <Fact>
     Public Sub EACS63IsFoundOnlyOnceCreated()
-        IO.File.Delete(IO.Path.Combine(Server.Data, "EACS_63.sqlite"))
+        SqlServerFixture.DropDatabase(Server.Data)
         RunUi(Sub()
                   Using f = ShowForm()
                       UseDefaultInstance(f)

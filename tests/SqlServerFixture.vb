@@ -32,11 +32,16 @@ Public Class SqlServerFixture
 
     ''' <summary>Creates EACS_63 from the schema, as the README's step does, after dropping it.</summary>
     Shared Sub CreateDatabase(data As String)
-        SqlConnection.ClearAllPools()
-        IO.File.Delete(IO.Path.Combine(data, "EACS_63.sqlite"))
+        DropDatabase(data)
         Using create = StandIn(data, "create EACS_63 """ & IO.Path.Combine(Folder, "EACS_63.sql") & """")
             create.WaitForExit()
         End Using
+    End Sub
+
+    ''' <summary>Drops EACS_63, after closing the pooled sessions that still hold it open.</summary>
+    Shared Sub DropDatabase(data As String)
+        SqlConnection.ClearAllPools()
+        IO.File.Delete(IO.Path.Combine(data, "EACS_63.sqlite"))
     End Sub
 
     Shared Function Query(sql As String, Optional server As String = ".") As DataTable

@@ -43,8 +43,7 @@ Public Class TransferTests
 
     <Fact>
     Public Sub WithoutEACS63TheWarningShowsAndTheProgramEnds()
-        Data.SqlClient.SqlConnection.ClearAllPools()
-        IO.File.Delete(IO.Path.Combine(Server.Data, "EACS_63.sqlite"))
+        SqlServerFixture.DropDatabase(Server.Data)
         Dim output = RunChild(Nothing, "transfer", ReadingTests.Fixture)
         Assert.Contains("MessageBox: UYARI|Önce AC-063.Exe yi Çalıştırıp Veritabanı Oluşturun", output)
         Assert.EndsWith("EXIT 0", output)
