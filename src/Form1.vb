@@ -1252,7 +1252,8 @@ Public Class Form1
             PersonelKayitVarmi = True
             ' persih, persid1 to persid4, name, surname, time, sifre1, sifre2, apb, state and
             ' every gate and motion field are read with no DBNull check. A null in any of them
-            ' throws and stops this tick before index advances.
+            ' throws; the Catch below shows the message and the person is skipped.
+            Try
             persid = dsPers.Tables(0).Rows(kayit)("persid")
             persih = dsPers.Tables(0).Rows(kayit)("persih")
             persid1 = dsPers.Tables(0).Rows(kayit)("persid1")
@@ -1262,7 +1263,7 @@ Public Class Form1
             If dsPers.Tables(0).Rows(kayit)("hexadecimal") Is System.DBNull.Value Then
                 hexadecimal = False
             Else
-                hexadecimal = True
+                hexadecimal = dsPers.Tables(0).Rows(kayit)("hexadecimal")
             End If
             name = dsPers.Tables(0).Rows(kayit)("name")
             surname = dsPers.Tables(0).Rows(kayit)("surname")
@@ -1273,8 +1274,7 @@ Public Class Form1
                 department = dsPers.Tables(0).Rows(kayit)("department")
             End If
             'DBNull durumu eklendi
-            If dsPers.Tables(0).Rows(kayit)("address1") Is System.DBNull.Value Or dsPers.Tables(0).Rows(kayit)("address2") Is System.DBNull.Value Or _
-            dsPers.Tables(0).Rows(kayit)("address3") Is System.DBNull.Value Then
+            If dsPers.Tables(0).Rows(kayit)("address") Is System.DBNull.Value Then
                 address = ""
             Else
                 address = dsPers.Tables(0).Rows(kayit)("address")
@@ -1576,10 +1576,11 @@ Public Class Form1
                 ' PersonelKaydet only reported in a message box.
                 MesajSave(persid)
             End If
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
 
-            ' index advances whether or not the person already existed. An exception thrown
-            ' earlier in this tick leaves index unchanged, and the timer is still enabled, so the
-            ' next tick reads the same row again.
+            ' index advances whether or not the person already existed or could be read.
             index = index + 1
         End If
 

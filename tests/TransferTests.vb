@@ -133,6 +133,28 @@ Public Class TransferTests
     End Sub
 
     <Fact>
+    Public Sub SourceFlagsAndAddressesAreKeptAndAPersonThatCannotBeReadIsReportedAndSkipped()
+        Dim seen As List(Of String) = Nothing
+        RunUi(Sub()
+                  Dim f = ShowForm()
+                  f.TextBox1.Text = ReadingTests.Fixture
+                  UseDefaultInstance(f)
+                  CallPrivate(f, "PersonnelAktar")
+                  Dim people = CType(PrivateField(f, "dsPers"), DataSet).Tables(0)
+                  people.Rows(0)("hexadecimal") = False
+                  people.Rows(1)("address") = DBNull.Value
+                  people.Rows(2)("sifre1") = DBNull.Value
+                  seen = Answering(Sub() Assert.True(WaitFor(Function() f.IsDisposed, 60)))
+              End Sub)
+        Assert.Contains(seen, Function(shown) shown.Contains("DBNull"))
+        Assert.Contains("BİLGİ|2 Personel Veri Tabanına Aktarıldı.", seen)
+        Dim stored = SqlServerFixture.Query("select * from Personnels order by persid")
+        Assert.Equal({1001L, 1002L}, stored.Rows.Cast(Of DataRow).Select(Function(r) CLng(r("persid"))))
+        Assert.Equal(False, stored.Rows(0)("hexadecimal"))
+        Assert.Equal("", stored.Rows(1)("address"))
+    End Sub
+
+    <Fact>
     Public Sub FailedInsertsAreReportedAndTheRunGoesOn()
         SqlServerFixture.Query("create unique index OneCode on Departments (code); create unique index OneBadge on Personnels (persih);" &
                                "insert into Departments (department, code) values ('X', 1); insert into Personnels (persid, persih) values (9999, 'H1002')")
