@@ -728,8 +728,7 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Inserts one gate. The Catch is empty, so a gate that fails to insert is skipped without any
-    ''' message.
+    ''' Inserts one gate. A failure shows a message and the caller goes on with the next gate.
     ''' </summary>
     Private Sub KapiKaydet(ByVal gateno As Integer, ByVal gatename As String, ByVal duration As Integer, ByVal groupno As Integer, ByVal voice As Boolean, ByVal active As Boolean)
         Dim ConnectionString As String
@@ -753,6 +752,7 @@ Public Class Form1
             SqlConnection.Open()
             SqlKomut.ExecuteNonQuery()
         Catch ex As Exception
+            MessageBox.Show("Kapi hata")
         Finally
             SqlConnection.Close()
             SqlConnection.Dispose()
@@ -790,11 +790,10 @@ Public Class Form1
             index = 0
             PersonelKayitSayisi = OleKayit.Tables(0).Rows.Count
             dsPers = OleKayit
-            ' Timer1 starts only when the table has rows. With an empty Personnels table no tick
-            ' ever runs, so no summary message appears and the form stays open. Button1 and
-            ' Button3 also stay disabled from the click that started the transfer.
-            Timer1.Enabled = True
         End If
+        ' Timer1 starts even for an empty Personnels table, so that its first tick shows the
+        ' summary and closes the form.
+        Timer1.Enabled = True
 
     End Sub
 
@@ -1085,7 +1084,7 @@ Public Class Form1
             SqlKomut.ExecuteNonQuery()
         Catch ex As Exception
             ' A failed insert shows the server's message and returns normally. The calling tick
-            ' still counts the person and calls MesajSave.
+            ' then finds the person missing, takes them off the count and adds no Mesaj row.
             MessageBox.Show(ex.Message)
         Finally
             SqlConnection.Close()
@@ -1174,13 +1173,11 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Adds a Mesaj row for a newly transferred person, with empty text and the current date.
+    ''' Adds a Mesaj row for a newly transferred person, with empty text and the current date and time.
     ''' </summary>
     Private Sub MesajSave(ByVal Persid As Double)
         Dim ConnectionString As String
-        ' ToShortDateString drops the time, and converting back to Date gives midnight of the
-        ' current day.
-        Dim Simdi As Date = Now.ToShortDateString
+        Dim Simdi As Date = Now
         Dim SqlConnection As System.Data.SqlClient.SqlConnection
         Dim SqlKomut As System.Data.SqlClient.SqlCommand
         ConnectionString = "Server=" & AnaFormVeritabaniAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
@@ -1188,9 +1185,9 @@ Public Class Form1
         SqlKomut = New SqlClient.SqlCommand("Insert Into Mesaj (persid,pers,department,tarih,saat,mesaj,okundu,tekrar) " & _
                                             " values (@persid,'','',@tarih,@saat,'',0,0)", SqlConnection)
         SqlKomut.Parameters.Add("@persid", SqlDbType.BigInt).Value = Persid
-        ' The "yyyyMMdd" format always yields 8 characters, which matches the parameter Size.
+        ' The "yyyyMMdd" and "HH:mm:ss" formats always yield 8 characters, which matches the parameter Size.
         SqlKomut.Parameters.Add("@tarih", SqlDbType.NVarChar, 8).Value = Format(Simdi, "yyyyMMdd")
-        SqlKomut.Parameters.Add("@saat", SqlDbType.NVarChar, 8).Value = Format(Simdi, "yyyyMMdd")
+        SqlKomut.Parameters.Add("@saat", SqlDbType.NVarChar, 8).Value = Format(Simdi, "HH:mm:ss")
         ' Failures here are swallowed. The person stays inserted, and no Mesaj row or message
         ' appears.
         Try
@@ -1221,9 +1218,8 @@ Public Class Form1
         If index = PersonelKayitSayisi Then
 
             Timer1.Enabled = False
-            ' This branch runs only after PersonnelAktar found at least one row. Each processed
-            ' row sets PersonelKayitVarmi before anything else, so this condition always holds
-            ' here, whatever the other three flags say.
+            ' Each processed row sets PersonelKayitVarmi before anything else. With an empty
+            ' Personnels table the summary shows only if gates, departments or schedules were found.
             If PersonelKayitVarmi = True Or _
                 KapiKayitVarmi = True Or _
                 DepartmanKayitVarmi = True Or _
@@ -1561,8 +1557,7 @@ Public Class Form1
                 Label2.BackColor = Color.Silver
                 Label2.ForeColor = Color.Black
                 ProgressBar1.Value = ProgressBar1.Value + 1
-                ' The count goes up before PersonelKaydet runs, so a person whose insert fails is
-                ' still included in the total shown at the end.
+                ' The count goes up before PersonelKaydet runs, and back down below if the insert fails.
                 kayitedilenindex = kayitedilenindex + 1
                 If ComboBox1.SelectedIndex = 0 Then
                     Label2.Text = "Transfer Personnels : " & kayitedilenindex
@@ -1572,9 +1567,13 @@ Public Class Form1
                     Label2.Text = "Aktarılan Personel Sayısı : " & kayitedilenindex
                 End If
                 PersonelKaydet(persid, persih, persid1, persid2, persid3, persid4, hexadecimal, name, surname, department, address, phone, mobil, access, credit, time, time1, time2, time3, time4, time5, time6, time7, time8, sifre1, sifre2, apb, state, picture, gate1, motion1, gate2, motion2, gate3, motion3, gate4, motion4, gate5, motion5, gate6, motion6, gate7, motion7, gate8, motion8, gate9, motion9, gate10, motion10, gate11, motion11, gate12, motion12, gate13, motion13, gate14, motion14, gate15, motion15, gate16, motion16, gate17, motion17, gate18, motion18, gate19, motion19, gate20, motion20, gate21, motion21, gate22, motion22, gate23, motion23, gate24, motion24, gate25, motion25, gate26, motion26, gate27, motion27, gate28, motion28, gate29, motion29, gate30, motion30, gate31, motion31, gate32, motion32, gate33, motion33, gate34, motion34, gate35, motion35, gate36, motion36, gate37, motion37, gate38, motion38, gate39, motion39, gate40, motion40, gate41, motion41, gate42, motion42, gate43, motion43, gate44, motion44, gate45, motion45, gate46, motion46, gate47, motion47, gate48, motion48, gate49, motion49, gate50, motion50, gate51, motion51, gate52, motion52, gate53, motion53, gate54, motion54, gate55, motion55, gate56, motion56, gate57, motion57, gate58, motion58, gate59, motion59, gate60, motion60, gate61, motion61, gate62, motion62, gate63, motion63, gate64, motion64, gate65, motion65, gate66, motion66, gate67, motion67, gate68, motion68, gate69, motion69, gate70, motion70, gate71, motion71, gate72, motion72, gate73, motion73, gate74, motion74, gate75, motion75, gate76, motion76, gate77, motion77, gate78, motion78, gate79, motion79, gate80, motion80, gate81, motion81, gate82, motion82, gate83, motion83, gate84, motion84, gate85, motion85, gate86, motion86, gate87, motion87, gate88, motion88, gate89, motion89, gate90, motion90, gate91, motion91, gate92, motion92, motion93, gate93, motion94, gate94, motion95, gate95, gate96, motion96, gate97, motion97, gate98, motion98, gate99, motion99)
-                ' MesajSave runs after every insert attempt, including one whose failure
-                ' PersonelKaydet only reported in a message box.
-                MesajSave(persid)
+                ' MesajSave runs only when the person is now in the target; a failed insert,
+                ' which PersonelKaydet reported in a message box, is not counted.
+                If PersonelVarmi(persid) = True Then
+                    MesajSave(persid)
+                Else
+                    kayitedilenindex = kayitedilenindex - 1
+                End If
             End If
             Catch ex As Exception
                 MessageBox.Show(ex.Message)

@@ -161,9 +161,9 @@ Public Class TransferTests
         Dim seen = Transfer()
         Assert.Contains("|Departman hata", seen)
         Assert.Contains(seen, Function(shown) shown.Contains("UNIQUE"))
-        Assert.Contains("BİLGİ|3 Personel Veri Tabanına Aktarıldı.", seen)
+        Assert.Contains("BİLGİ|2 Personel Veri Tabanına Aktarıldı.", seen)
         Assert.Equal({"X", "ÜRETİM"}, SqlServerFixture.Query("select * from Departments").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("department"))))
         Assert.Equal({1001L, 1003L, 9999L}, SqlServerFixture.Query("select persid from Personnels order by persid").Rows.Cast(Of DataRow).Select(Function(r) CLng(r("persid"))))
-        Assert.Equal(3, SqlServerFixture.Query("select * from Mesaj").Rows.Count)
+        Assert.Equal(2, SqlServerFixture.Query("select * from Mesaj").Rows.Count)
     End Sub
 End Class
