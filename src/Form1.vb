@@ -1212,7 +1212,7 @@ Public Class Form1
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Dim kayit As Integer = index
 
-        ' index runs from 0 up to PersonelKayitSayisi. Each tick handles the row at index and then
+        ' index runs from 0 up to PersonelKayitSayisi. Each tick takes the row at index and
         ' advances it. With 3 rows, ticks one to three handle rows 0, 1 and 2, and the fourth tick
         ' sees index = 3 and finishes.
         If index = PersonelKayitSayisi Then
@@ -1249,6 +1249,9 @@ Public Class Form1
             ' persih, persid1 to persid4, name, surname, time, sifre1, sifre2, apb, state and
             ' every gate and motion field are read with no DBNull check. A null in any of them
             ' throws; the Catch below shows the message and the person is skipped.
+            ' index advances first, whether or not the person already existed or could be read,
+            ' so no later tick reads this row again, even while a message box is open.
+            index = index + 1
             Try
             persid = dsPers.Tables(0).Rows(kayit)("persid")
             persih = dsPers.Tables(0).Rows(kayit)("persih")
@@ -1578,9 +1581,6 @@ Public Class Form1
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try
-
-            ' index advances whether or not the person already existed or could be read.
-            index = index + 1
         End If
 
     End Sub
