@@ -386,10 +386,7 @@ Public Class Form1
         Dim ConnectionString, Select_Command As String
         Dim OleConnection As System.Data.OleDb.OleDbConnection
         Dim OleAdapter As System.Data.OleDb.OleDbDataAdapter
-        Dim OleKomut As System.Data.OleDb.OleDbCommand
         Dim OleKayit As DataSet
-        Dim OleReader As System.Data.OleDb.OleDbDataReader
-        Dim OleAdapterUser As System.Data.OleDb.OleDbDataAdapter
         Dim VTyolu As String = TextBox1.Text
 
         ' Mode=Read opens the Access file read-only, so the source is never changed by this tool.
@@ -457,10 +454,7 @@ Public Class Form1
         Dim ConnectionString, Select_Command As String
         Dim SqlConnection As System.Data.SqlClient.SqlConnection
         Dim SqlAdapter As System.Data.SqlClient.SqlDataAdapter
-        Dim sqlKomut As System.Data.SqlClient.SqlCommand
         Dim SqlKayit As DataSet
-        Dim sqlreader As System.Data.SqlClient.SqlDataReader
-        Dim SqlAdapterUser As System.Data.SqlClient.SqlDataAdapter
 
         ' The same connection string is built in every method here. A different server or database
         ' name needs the same edit in each of them.
@@ -494,10 +488,7 @@ Public Class Form1
         Dim ConnectionString, Select_Command As String
         Dim SqlConnection As System.Data.SqlClient.SqlConnection
         Dim SqlAdapter As System.Data.SqlClient.SqlDataAdapter
-        Dim sqlKomut As System.Data.SqlClient.SqlCommand
         Dim SqlKayit As DataSet
-        Dim sqlreader As System.Data.SqlClient.SqlDataReader
-        Dim SqlAdapterUser As System.Data.SqlClient.SqlDataAdapter
 
         ConnectionString = "Server=" & AnaFormVeritabaniAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
 
@@ -525,10 +516,7 @@ Public Class Form1
         Dim ConnectionString, Select_Command As String
         Dim SqlConnection As System.Data.SqlClient.SqlConnection
         Dim SqlAdapter As System.Data.SqlClient.SqlDataAdapter
-        Dim sqlKomut As System.Data.SqlClient.SqlCommand
         Dim SqlKayit As DataSet
-        Dim sqlreader As System.Data.SqlClient.SqlDataReader
-        Dim SqlAdapterUser As System.Data.SqlClient.SqlDataAdapter
 
         ConnectionString = "Server=" & AnaFormVeritabaniAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
         SqlConnection = New SqlClient.SqlConnection(ConnectionString)
@@ -608,12 +596,9 @@ Public Class Form1
         Dim ConnectionString, Select_Command As String
         Dim OleConnection As System.Data.OleDb.OleDbConnection
         Dim OleAdapter As System.Data.OleDb.OleDbDataAdapter
-        Dim OleKomut As System.Data.OleDb.OleDbCommand
         Dim department As String
         Dim OleKayit As DataSet
         Dim Password As String
-        Dim OleReader As System.Data.OleDb.OleDbDataReader
-        Dim OleAdapterUser As System.Data.OleDb.OleDbDataAdapter
         Dim VTyolu As String = TextBox1.Text
 
         ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
@@ -686,11 +671,8 @@ Public Class Form1
         Dim ConnectionString, Select_Command As String
         Dim OleConnection As System.Data.OleDb.OleDbConnection
         Dim OleAdapter As System.Data.OleDb.OleDbDataAdapter
-        Dim OleKomut As System.Data.OleDb.OleDbCommand
         Dim OleKayit As DataSet
         Dim gatename As String
-        Dim OleReader As System.Data.OleDb.OleDbDataReader
-        Dim OleAdapterUser As System.Data.OleDb.OleDbDataAdapter
         Dim duration As Integer
         Dim groupno As Integer
         Dim voice As Boolean
@@ -768,10 +750,7 @@ Public Class Form1
         Dim ConnectionString, Select_Command As String
         Dim OleConnection As System.Data.OleDb.OleDbConnection
         Dim OleAdapter As System.Data.OleDb.OleDbDataAdapter
-        Dim OleKomut As System.Data.OleDb.OleDbCommand
         Dim OleKayit As DataSet
-        Dim OleReader As System.Data.OleDb.OleDbDataReader
-        Dim OleAdapterUser As System.Data.OleDb.OleDbDataAdapter
         Dim VTyolu As String = TextBox1.Text
 
         ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
@@ -1129,13 +1108,9 @@ Public Class Form1
         ' if this retry also fails.
         If Veritabani = False Then
             AnaFormVeritabaniAdi = "."
-            Dim ConnectionString2, Select_Command As String
+            Dim ConnectionString2 As String
             Dim SqlConnection2 As System.Data.SqlClient.SqlConnection
-            Dim SqlAdapter2 As System.Data.SqlClient.SqlDataAdapter
             Dim sqlKomut2 As System.Data.SqlClient.SqlCommand
-            Dim SqlKayit2 As DataSet
-            Dim sqlreader2 As System.Data.SqlClient.SqlDataReader
-            Dim SqlAdapterUser2 As System.Data.SqlClient.SqlDataAdapter
             ConnectionString2 = "Server=" & AnaFormVeritabaniAdi & ";Database=Master;Integrated Security=SSPI;user=sa"
             SqlConnection2 = New SqlClient.SqlConnection(ConnectionString2)
             sqlKomut2 = New SqlClient.SqlCommand("select * from sys.databases where name='EACS_63'", SqlConnection2)

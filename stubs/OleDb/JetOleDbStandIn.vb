@@ -92,12 +92,4 @@ Namespace Global.System.Data.OleDb
         Private Declare Function SQLDisconnect Lib "libodbc.so.2" (ByVal dbc As IntPtr) As Short
         Private Declare Function SQLFreeHandle Lib "libodbc.so.2" (ByVal type As Short, ByVal handle As IntPtr) As Short
     End Class
-
-    ''' <summary>Declared by Form1 and never used.</summary>
-    Public Class OleDbCommand
-    End Class
-
-    ''' <summary>Declared by Form1 and never used.</summary>
-    Public Class OleDbDataReader
-    End Class
 End Namespace
