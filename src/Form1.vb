@@ -10,8 +10,8 @@ Public Class Form1
     ''' </summary>
     Dim Language As Integer
     Dim SQLVarmi As String = ""
-    Dim AnaFormVeritabaniAdi As String
-    Dim a As String = ""
+    Dim SQLSunucuAdi As String
+    Dim SQLAltAnahtar As String = ""
 #Region "Personnels Variables"
     ''' <summary>
     ''' Holds the personnel row currently being transferred. Timer1_Tick overwrites these fields on
@@ -324,7 +324,7 @@ Public Class Form1
         Try
             ' The MSSQL.1 key is treated as a required part of the SQL Server setup. Only its
             ' presence is tested.
-            a = SubKey_Software.OpenSubKey("MSSQL.1").ToString()
+            SQLAltAnahtar = SubKey_Software.OpenSubKey("MSSQL.1").ToString()
         Catch ex As Exception
             Me.Hide()
             If Language = 1 Then
@@ -340,10 +340,10 @@ Public Class Form1
             ' If the SQLEXPRESS key exists, the named local instance is used; otherwise the
             ' default local instance is used. GetVeritabaniVarmi may still replace this choice
             ' with ".".
-            a = SubKey_Software.OpenSubKey("SQLEXPRESS").ToString()
-            AnaFormVeritabaniAdi = ".\SQLEXPRESS"
+            SQLAltAnahtar = SubKey_Software.OpenSubKey("SQLEXPRESS").ToString()
+            SQLSunucuAdi = ".\SQLEXPRESS"
         Catch ex As Exception
-            AnaFormVeritabaniAdi = "."
+            SQLSunucuAdi = "."
         End Try
 
         ' EACS_63 must already exist on the chosen server. This tool only inserts rows and never
@@ -458,7 +458,7 @@ Public Class Form1
 
         ' The same connection string is built in every method here. A different server or database
         ' name needs the same edit in each of them.
-        ConnectionString = "Server=" & AnaFormVeritabaniAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
+        ConnectionString = "Server=" & SQLSunucuAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
 
         SqlConnection = New SqlClient.SqlConnection(ConnectionString)
 
@@ -490,7 +490,7 @@ Public Class Form1
         Dim SqlAdapter As System.Data.SqlClient.SqlDataAdapter
         Dim SqlKayit As DataSet
 
-        ConnectionString = "Server=" & AnaFormVeritabaniAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
+        ConnectionString = "Server=" & SQLSunucuAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
 
         SqlConnection = New SqlClient.SqlConnection(ConnectionString)
 
@@ -518,7 +518,7 @@ Public Class Form1
         Dim SqlAdapter As System.Data.SqlClient.SqlDataAdapter
         Dim SqlKayit As DataSet
 
-        ConnectionString = "Server=" & AnaFormVeritabaniAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
+        ConnectionString = "Server=" & SQLSunucuAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
         SqlConnection = New SqlClient.SqlConnection(ConnectionString)
 
         Select_Command = "Select Count(*) as sayi From Departments where department=@department"
@@ -542,7 +542,7 @@ Public Class Form1
 
         Dim SqlConnection As System.Data.SqlClient.SqlConnection
         Dim SqlKomut As System.Data.SqlClient.SqlCommand
-        ConnectionString = "Server=" & AnaFormVeritabaniAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
+        ConnectionString = "Server=" & SQLSunucuAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
         SqlConnection = New SqlClient.SqlConnection(ConnectionString)
         SqlKomut = New SqlClient.SqlCommand("Insert Into KapiSaat " & _
         "(Persid,Kapiid,sira,Zaman0,Zaman1,Gun1,Gun2,Gun3,Gun4,Gun5,Gun6,Gun7,TarihAktif,Tarih0,Tarih1) values (@Persid,@Kapiid,@sira,@Zaman0,@Zaman1,@Gun1,@Gun2,@Gun3,@Gun4,@Gun5,@Gun6,@Gun7,@TarihAktif,@Tarih0,@Tarih1)", SqlConnection)
@@ -640,7 +640,7 @@ Public Class Form1
 
         Dim SqlConnection As System.Data.SqlClient.SqlConnection
         Dim SqlKomut As System.Data.SqlClient.SqlCommand
-        ConnectionString = "Server=" & AnaFormVeritabaniAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
+        ConnectionString = "Server=" & SQLSunucuAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
         SqlConnection = New SqlClient.SqlConnection(ConnectionString)
         SqlKomut = New SqlClient.SqlCommand("Insert Into Departments (department,Password,code) values (@department,@Password,@code)", SqlConnection)
 
@@ -717,7 +717,7 @@ Public Class Form1
 
         Dim SqlConnection As System.Data.SqlClient.SqlConnection
         Dim SqlKomut As System.Data.SqlClient.SqlCommand
-        ConnectionString = "Server=" & AnaFormVeritabaniAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
+        ConnectionString = "Server=" & SQLSunucuAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
         SqlConnection = New SqlClient.SqlConnection(ConnectionString)
         SqlKomut = New SqlClient.SqlCommand("Insert Into Gates (gateno,[name],duration,groupno,Voice,active,sesdosyaismi) " & _
                                             "values (@gateno,@name,@duration,@groupno,@Voice,@active,@sesdosyaismi)", SqlConnection)
@@ -784,7 +784,7 @@ Public Class Form1
         Dim ConnectionString As String
         Dim SqlConnection As System.Data.SqlClient.SqlConnection
         Dim SqlKomut As System.Data.SqlClient.SqlCommand
-        ConnectionString = "Server=" & AnaFormVeritabaniAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
+        ConnectionString = "Server=" & SQLSunucuAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
         SqlConnection = New SqlClient.SqlConnection(ConnectionString)
 
         ' Columns and values pair up by position, so an edit to one list needs the same edit at
@@ -1074,7 +1074,7 @@ Public Class Form1
 
     ''' <summary>
     ''' Checks master for the EACS_63 database on the current server name, retrying once against the
-    ''' default local instance. As a side effect it may change AnaFormVeritabaniAdi.
+    ''' default local instance. As a side effect it may change SQLSunucuAdi.
     ''' </summary>
     Private Function GetVeritabaniVarmi() As Boolean
         Dim Veritabani As Boolean = False
@@ -1084,7 +1084,7 @@ Public Class Form1
         Dim SqlReader As System.Data.SqlClient.SqlDataReader
         ' Integrated Security=SSPI logs in with the Windows account running the tool. With
         ' integrated security on, the user keyword is ignored.
-        ConnectionString = "Server=" & AnaFormVeritabaniAdi & ";Database=Master;Integrated Security=SSPI;user=sa"
+        ConnectionString = "Server=" & SQLSunucuAdi & ";Database=Master;Integrated Security=SSPI;user=sa"
         SqlConnection = New SqlClient.SqlConnection(ConnectionString)
         SqlKomut = New SqlClient.SqlCommand("select * from sys.databases where name='EACS_63'", SqlConnection)
         Try
@@ -1107,11 +1107,11 @@ Public Class Form1
         ' for every later connection. This happens even if ".\SQLEXPRESS" had been chosen and even
         ' if this retry also fails.
         If Veritabani = False Then
-            AnaFormVeritabaniAdi = "."
+            SQLSunucuAdi = "."
             Dim ConnectionString2 As String
             Dim SqlConnection2 As System.Data.SqlClient.SqlConnection
             Dim sqlKomut2 As System.Data.SqlClient.SqlCommand
-            ConnectionString2 = "Server=" & AnaFormVeritabaniAdi & ";Database=Master;Integrated Security=SSPI;user=sa"
+            ConnectionString2 = "Server=" & SQLSunucuAdi & ";Database=Master;Integrated Security=SSPI;user=sa"
             SqlConnection2 = New SqlClient.SqlConnection(ConnectionString2)
             sqlKomut2 = New SqlClient.SqlCommand("select * from sys.databases where name='EACS_63'", SqlConnection2)
             ' Open runs outside the Try, so if the default instance cannot be reached the
@@ -1155,7 +1155,7 @@ Public Class Form1
         Dim Simdi As Date = Now
         Dim SqlConnection As System.Data.SqlClient.SqlConnection
         Dim SqlKomut As System.Data.SqlClient.SqlCommand
-        ConnectionString = "Server=" & AnaFormVeritabaniAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
+        ConnectionString = "Server=" & SQLSunucuAdi & ";Database=EACS_63;Integrated Security=SSPI;user=sa"
         SqlConnection = New SqlClient.SqlConnection(ConnectionString)
         SqlKomut = New SqlClient.SqlCommand("Insert Into Mesaj (persid,pers,department,tarih,saat,mesaj,okundu,tekrar) " & _
                                             " values (@persid,'','',@tarih,@saat,'',0,0)", SqlConnection)

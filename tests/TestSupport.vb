@@ -59,7 +59,7 @@ Module TestSupport
 
     ''' <summary>Sets the server name as Button3_Click does when no SQLEXPRESS key is found.</summary>
     Sub UseDefaultInstance(f As Form1)
-        GetType(Form1).GetField("AnaFormVeritabaniAdi", Hidden).SetValue(f, ".")
+        GetType(Form1).GetField("SQLSunucuAdi", Hidden).SetValue(f, ".")
     End Sub
 
     ''' <summary>
