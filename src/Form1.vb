@@ -418,7 +418,7 @@ Public Class Form1
             ' The designer leaves Maximum at its default of 100, and setting Value above Maximum
             ' throws. The reset has to come before the increment. The bar therefore cycles instead
             ' of showing overall progress: 250 rows pass 100 twice and end at 50.
-            If ProgressBar1.Value = 100 Then
+            If ProgressBar1.Value = ProgressBar1.Maximum Then
                 ProgressBar1.Value = 0
             End If
             ProgressBar1.Value = ProgressBar1.Value + 1
@@ -613,7 +613,7 @@ Public Class Form1
         OleAdapter.Fill(OleKayit, "Departments")
         For N As Integer = 0 To OleKayit.Tables(0).Rows.Count - 1
 
-            If ProgressBar1.Value = 100 Then
+            If ProgressBar1.Value = ProgressBar1.Maximum Then
                 ProgressBar1.Value = 0
             End If
             DepartmanKayitVarmi = True
@@ -690,7 +690,7 @@ Public Class Form1
 
         Dim gateno As Integer
         For N As Integer = 0 To OleKayit.Tables(0).Rows.Count - 1
-            If ProgressBar1.Value = 100 Then
+            If ProgressBar1.Value = ProgressBar1.Maximum Then
                 ProgressBar1.Value = 0
             End If
             KapiKayitVarmi = True
@@ -1201,7 +1201,7 @@ Public Class Form1
                 KapiSaatKayitVarmi = True Then
 
                 ' The bar is set full for the final message, whatever point its cycle had reached.
-                ProgressBar1.Value = 100
+                ProgressBar1.Value = ProgressBar1.Maximum
 
                 If ComboBox1.SelectedIndex = 0 Then
                     MessageBox.Show(kayitedilenindex & "Personnels Transfered Database.", "INFORMATION", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -1217,7 +1217,7 @@ Public Class Form1
             End If
         Else
 
-            If ProgressBar1.Value = 100 Then
+            If ProgressBar1.Value = ProgressBar1.Maximum Then
                 ProgressBar1.Value = 0
             End If
             PersonelKayitVarmi = True
